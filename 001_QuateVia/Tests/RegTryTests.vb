@@ -147,20 +147,13 @@ Public Class RegTryTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub ServerRefusalsOfPurchaseDataShowTheirMessages()
+    Private Shared Sub AssertRefusals(ByVal expected As Dictionary(Of String, String), ByVal check As Func(Of Boolean))
         Using server As New LocalServer("")
             NewRegTry(server.Url)
-            Dim expected As New Dictionary(Of String, String) From {
-                {"0", Strings.msg4ChkData4PurchFailNormal},
-                {"1", Strings.msg4ChkData4PurchFailOnlineCnt},
-                {"3", Strings.msg4ChkData4PurchFailEndTime & vbNewLine & Strings.msg4ChkData4PurchFailEndTime2},
-                {"5", Strings.msg4ChkData4PurchFailNormal},
-                {"garbage", Strings.msg4ChkData4PurchFailNormal}}
             For Each answer As KeyValuePair(Of String, String) In expected
                 server.Answer = answer.Key
                 Using closer As New DialogCloser()
-                    Assert.False(RegTry.CheckData4Purch(StoredRc, "S", "T", "", RegTry.xmlCt))
+                    Assert.False(check())
                     Assert.Equal({answer.Value}, closer.Messages)
                 End Using
             Next
@@ -168,22 +161,24 @@ Public Class RegTryTests
     End Sub
 
     <Fact>
+    Public Sub ServerRefusalsOfPurchaseDataShowTheirMessages()
+        AssertRefusals(New Dictionary(Of String, String) From {
+                           {"0", Strings.msg4ChkData4PurchFailNormal},
+                           {"1", Strings.msg4ChkData4PurchFailOnlineCnt},
+                           {"3", Strings.msg4ChkData4PurchFailEndTime & vbNewLine & Strings.msg4ChkData4PurchFailEndTime2},
+                           {"5", Strings.msg4ChkData4PurchFailNormal},
+                           {"garbage", Strings.msg4ChkData4PurchFailNormal}},
+                       Function() RegTry.CheckData4Purch(StoredRc, "S", "T", "", RegTry.xmlCt))
+    End Sub
+
+    <Fact>
     Public Sub ServerRefusalsOfTrialDataShowTheirMessages()
-        Using server As New LocalServer("")
-            NewRegTry(server.Url)
-            Dim expected As New Dictionary(Of String, String) From {
-                {"0", Strings.msg4ChkData4TrialFailSN},
-                {"1", Strings.msg4ChkData4TrialFailOnlineCnt},
-                {"3", Strings.msg4ChkData4TrialFailEndTime},
-                {"garbage", Strings.msg4ChkData4TrialFailSN}}
-            For Each answer As KeyValuePair(Of String, String) In expected
-                server.Answer = answer.Key
-                Using closer As New DialogCloser()
-                    Assert.False(RegTry.CheckData4Trial(TrialCode, "T", "", "10"))
-                    Assert.Equal({answer.Value}, closer.Messages)
-                End Using
-            Next
-        End Using
+        AssertRefusals(New Dictionary(Of String, String) From {
+                           {"0", Strings.msg4ChkData4TrialFailSN},
+                           {"1", Strings.msg4ChkData4TrialFailOnlineCnt},
+                           {"3", Strings.msg4ChkData4TrialFailEndTime},
+                           {"garbage", Strings.msg4ChkData4TrialFailSN}},
+                       Function() RegTry.CheckData4Trial(TrialCode, "T", "", "10"))
     End Sub
 
     <Fact>
