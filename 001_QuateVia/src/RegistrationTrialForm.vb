@@ -67,6 +67,14 @@ Public Class RegistrationTrialForm
         MessageBox.Show(Me, msg, My.Resources.MyStrings.msgCapInfo, MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 
+    ''' <summary>The trimmed code in the box, or Nothing after telling the user that its format is wrong.</summary>
+    Private Function ReadCode(ByVal box As TextBox, ByVal isValid As Func(Of String, Boolean), ByVal formatError As String) As String
+        Dim code As String = box.Text.Trim
+        If isValid(code) Then Return code
+        ShowInfo(formatError)
+        Return Nothing
+    End Function
+
     Private Sub RegistrationTrialForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         CenterToScreen()
         Icon = My.Resources.AppIcon
@@ -85,11 +93,8 @@ Public Class RegistrationTrialForm
     End Sub
 
     Private Sub btnReg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReg.Click
-        Dim sn As String = txtRC.Text.Trim
-        If Not ChkPattern4PurchSN(sn) Then
-            ShowInfo(My.Resources.MyStrings.msgRCFormatError)
-            Return
-        End If
+        Dim sn As String = ReadCode(txtRC, AddressOf ChkPattern4PurchSN, My.Resources.MyStrings.msgRCFormatError)
+        If sn Is Nothing Then Return
         Dim misc As String = RegTry.xmlObj.myXElem.Element("Miscellaneous").Value
         If RegTry.CheckData4Purch(sn, IIf(enVersion, "E", "S"), "T", misc, RegTry.xmlCt) Then
             RegTry.registered = True
@@ -104,11 +109,8 @@ Public Class RegistrationTrialForm
     End Sub
 
     Private Sub btnTry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTry.Click
-        Dim tc As String = txtTC.Text.Trim
-        If Not ChkPattern4TrialSN(tc) Then
-            ShowInfo(My.Resources.MyStrings.msgTCFormatError)
-            Return
-        End If
+        Dim tc As String = ReadCode(txtTC, AddressOf ChkPattern4TrialSN, My.Resources.MyStrings.msgTCFormatError)
+        If tc Is Nothing Then Return
         Dim misc As String = RegTry.xmlObj.myXElem.Element("Miscellaneous").Value
         If RegTry.CheckData4Trial(tc, "T", misc, RegTry.ProductTrialPeriod) Then
             If RegTry.registeringWhileTry Then
@@ -124,11 +126,8 @@ Public Class RegistrationTrialForm
     End Sub
 
     Private Sub btnGetRC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetRC.Click
-        Dim sn As String = txtRC.Text.Trim
-        If Not ChkPattern4PurchSN(sn) Then
-            ShowInfo(My.Resources.MyStrings.msgRCFormatError)
-            Return
-        End If
+        Dim sn As String = ReadCode(txtRC, AddressOf ChkPattern4PurchSN, My.Resources.MyStrings.msgRCFormatError)
+        If sn Is Nothing Then Return
         If Not RegTry.CheckSn4Purch(sn) Then Return
         Dim period As Integer = Choose(cboPeriods.SelectedIndex + 1, 365, 730, 20000)
         RegTry.rc = sn
