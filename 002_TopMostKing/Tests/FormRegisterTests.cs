@@ -110,9 +110,8 @@ namespace TopMostKing.Tests
         {
             DeleteSettings();
             using (FormMain fm = StartBehindTheGate())
-            using (FormRegister frm = new FormRegister())
+            using (FormRegister frm = ShowRegister(free: true))
             {
-                frm.Show();
                 Assert.True(frm.pnlTC.Visible);
                 Assert.False(frm.pnlRC.Visible);
                 frm.rdoReg.Checked = true;
@@ -137,9 +136,8 @@ namespace TopMostKing.Tests
         {
             DeleteSettings();
             using (FormMain fm = StartBehindTheGate())
-            using (FormRegister frm = new FormRegister())
+            using (FormRegister frm = ShowRegister(free: true))
             {
-                frm.Show();
                 frm.txtRC.Text = "AAAAAABBBBBBCCCCCCDDDDDDEEEEEE";
                 Assert.Equal(Rc, frm.txtRC.Text);
                 frm.txtRC.Text = "AAAAAABBBBBBCCCCCCDDDDDDEEEEE";
