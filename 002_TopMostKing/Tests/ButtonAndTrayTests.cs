@@ -1,3 +1,4 @@
+using System;
 using System.IO;
 using System.Windows.Forms;
 using Microsoft.Win32;
@@ -80,14 +81,19 @@ namespace TopMostKing.Tests
     
 
         [Fact]
-        public void ClosedWritesTheSettingsAndTakesTheTrayIconAway()
+        public void ClosedWritesTheSettingsAndTakesTheTrayIconTheHookAndTheApertureAway()
         {
             DeleteSettings();
             using (FormMain fm = StartBehindTheGate())
             {
                 Field<CheckBox>(fm, "chkAudioOn").Checked = true;
+                Field<CheckBox>(fm, "chkApertureOn").Checked = true;
+                var aperture = Field<ScreenClickHighlighter>(fm, "aperture");
+                IntPtr hook = Field<IntPtr>(fm, "mouseHook");
                 Call(fm, "FormMain_FormClosed", fm, new FormClosedEventArgs(CloseReason.ApplicationExitCall));
                 Assert.False(Field<NotifyIcon>(fm, "notifyIcon1").Visible);
+                Assert.False(Win32.UnhookWindowsHookEx(hook));   // already taken away
+                Assert.True(Field<bool>(aperture, "_disposed"));
                 Assert.Equal("true", System.Xml.Linq.XElement.Load(MruPath).Element("chkAudioOn").Value);
             }
         }

@@ -1,8 +1,12 @@
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;
+using System.Drawing;
 using System.Globalization;
 using System.IO;
+using System.Media;
+using System.Runtime.InteropServices;
+using System.Threading.Tasks;
 using System.Windows.Forms;
 using System.Xml.Linq;
 using Microsoft.Win32;
@@ -66,6 +70,8 @@ namespace TopMostKing
             // FormRegister ends the program when it is closed unregistered.
             if (!registered)
                 new FormRegister().ShowDialog();
+            mouseProc = MouseHookProc;   // the field keeps the callback alive for as long as the hook
+            mouseHook = Win32.SetWindowsHookEx(Win32.WH_MOUSE_LL, mouseProc, Win32.GetModuleHandle(null), 0);
             notifyIcon1.Visible = true;
         }
 
@@ -141,6 +147,8 @@ namespace TopMostKing
         {
             mruObj.Save();
             notifyIcon1.Visible = false;
+            Win32.UnhookWindowsHookEx(mouseHook);
+            aperture?.Dispose();
             rt.Dispose();
             rt.LidClose();
         }
@@ -228,6 +236,13 @@ namespace TopMostKing
         {
             ApertureOn = chkApertureOn.Checked;
             mruObj.SetOption(chkApertureOn.Name, ApertureOn);
+            if (ApertureOn && aperture == null)
+                aperture = new ScreenClickHighlighter();
+            else if (!ApertureOn && aperture != null)
+            {
+                aperture.Dispose();
+                aperture = null;
+            }
         }
 
         private void chkIconOn_CheckedChanged(object sender, EventArgs e)
@@ -391,10 +406,168 @@ namespace TopMostKing
             Application.Exit();
         }
 
-        // 鼠标钩子、指针、音效与 GIF（待实现） ***********************************
+        private void cmsNotifyIcon_Opened(object sender, EventArgs e)
+        {
+            hookPaused = true;
+        }
 
-        private void cmsNotifyIcon_Opened(object sender, EventArgs e) { }
-        private void cmsNotifyIcon_Closed(object sender, ToolStripDropDownClosedEventArgs e) { }
+        private void cmsNotifyIcon_Closed(object sender, ToolStripDropDownClosedEventArgs e)
+        {
+            hookPaused = false;
+        }
+
+        // 鼠标钩子 *************************************************************
+
+        private Win32.LowLevelMouseProc mouseProc;
+        private IntPtr mouseHook;
+        private bool hookPaused;
+        private ScreenClickHighlighter aperture;
+        private readonly SoundPlayer player = new SoundPlayer();
+        private Point lmbDownPt;
+        private uint lmbDownTime;
+        private bool lmbDoubleClick;
+
+        /// <summary>The global mouse hook: reacts to the buttons by the options, then passes each event on.</summary>
+        private IntPtr MouseHookProc(int nCode, IntPtr wParam, IntPtr lParam)
+        {
+            if (nCode >= 0 && !hookPaused)
+            {
+                var info = (Win32.MSLLHOOKSTRUCT)Marshal.PtrToStructure(lParam, typeof(Win32.MSLLHOOKSTRUCT));
+                var pt = new Point(info.pt.x, info.pt.y);
+                switch ((int)wParam)
+                {
+                    case Win32.WM_LBUTTONDOWN:
+                        lmbDoubleClick = info.time - lmbDownTime <= SystemInformation.DoubleClickTime
+                            && !Apart(pt, lmbDownPt, SystemInformation.DoubleClickSize);
+                        lmbDownTime = info.time;
+                        lmbDownPt = pt;
+                        if (ApertureOn)
+                            aperture.AddLeftClickEffect(pt);
+                        if (AudioOn)
+                            PlayAudio(txtAudioPath.Text);
+                        break;
+                    case Win32.WM_LBUTTONUP:
+                        uint held = info.time - lmbDownTime;
+                        int copy = cboCopy.SelectedIndex;
+                        if (CopyOn && SwitchHeld(CopySwitch, cboCopySwitch) && (copy == 0 && Apart(pt, lmbDownPt, SystemInformation.DragSize)
+                            || copy == 1 && lmbDoubleClick || copy == 2 && held >= nudLmbLag.Value))
+                            BeginInvoke((Action)Copy);
+                        PasteOn(cboPaste.SelectedIndex == 2 && held >= nudLmbLag2.Value);
+                        break;
+                    case Win32.WM_RBUTTONDOWN:
+                        if (ApertureOn)
+                            aperture.AddRightClickEffect(pt);
+                        if (AudioOn)
+                            PlayAudio(txtAudioPath2.Text);
+                        break;
+                    case Win32.WM_RBUTTONUP:
+                        PasteOn(cboPaste.SelectedIndex == 1);
+                        break;
+                    case Win32.WM_MBUTTONDOWN:
+                        if (TmkOn && (!CtrlMMB || KeyHeld(Win32.VK_CONTROL)))
+                            ToggleTopMost(info.pt);
+                        break;
+                    case Win32.WM_MBUTTONUP:
+                        PasteOn(cboPaste.SelectedIndex == 0);
+                        break;
+                }
+            }
+            return Win32.CallNextHookEx(mouseHook, nCode, wParam, lParam);
+        }
+
+        /// <summary>Whether b lies outside the rectangle of the given size centred on a.</summary>
+        private static bool Apart(Point a, Point b, Size size)
+        {
+            return Math.Abs(a.X - b.X) > size.Width / 2 || Math.Abs(a.Y - b.Y) > size.Height / 2;
+        }
+
+        private static bool KeyHeld(byte key)
+        {
+            return (Win32.GetAsyncKeyState(key) & 0x8000) != 0;
+        }
+
+        /// <summary>True when the switch is off, or while its key (Ctrl, Shift, Alt in the list's order) is held.</summary>
+        private static bool SwitchHeld(bool switchOn, ComboBox key)
+        {
+            return !switchOn || KeyHeld(new[] { Win32.VK_CONTROL, Win32.VK_SHIFT, Win32.VK_MENU }[key.SelectedIndex]);
+        }
+
+        /// <summary>Presses the keys in order and lets them go in reverse order.</summary>
+        private static void PressKeys(params byte[] keys)
+        {
+            foreach (byte key in keys)
+                Win32.keybd_event(key, 0, 0, UIntPtr.Zero);
+            for (int i = keys.Length - 1; i >= 0; i--)
+                Win32.keybd_event(keys[i], 0, Win32.KEYEVENTF_KEYUP, UIntPtr.Zero);
+        }
+
+        /// <summary>Toggles the top-most state of the top-level window under the point.</summary>
+        private void ToggleTopMost(Win32.Point pt)
+        {
+            IntPtr hwnd = Win32.GetAncestor(Win32.WindowFromPoint(pt), Win32.GA_ROOT);
+            if (hwnd == IntPtr.Zero || (Win32.GetWindowLong(hwnd, Win32.GWL_STYLE) & Win32.WS_CAPTION) != Win32.WS_CAPTION && !Apply2NoCaption)
+                return;
+            bool topMost = (Win32.GetWindowLong(hwnd, Win32.GWL_EXSTYLE) & Win32.WS_EX_TOPMOST) != 0;
+            Win32.SetWindowPos(hwnd, topMost ? Win32.HWND_NOTOPMOST : Win32.HWND_TOPMOST, 0, 0, 0, 0,
+                Win32.SWP_NOMOVE | Win32.SWP_NOSIZE | Win32.SWP_NOACTIVATE);
+        }
+
+        /// <summary>Copies the selection, then rewrites the copied text by the text options.</summary>
+        private async void Copy()
+        {
+            PressKeys(Win32.VK_CONTROL, Win32.VK_C);
+            if (CopyEsc)
+                PressKeys(Win32.VK_ESCAPE);
+            await Task.Delay(100);   // time for the window under the pointer to fill the clipboard
+            if (!Clipboard.ContainsText())
+                return;
+            string text = RewriteText(Clipboard.GetText());
+            if (text == "")
+                return;
+            if (RemoveSpaces || AddSpaces || RemoveNewLines || RemoveFormat)
+                Clipboard.SetText(text);   // plain text only
+            if (PasteOneByOne)
+                pasteQueue.Enqueue(text);
+        }
+
+        internal string RewriteText(string text)
+        {
+            if (RemoveSpaces)
+                text = text.Replace(" ", "");
+            if (RemoveNewLines)
+                text = text.Replace("\r\n", "").Replace("\n", "").Replace("\r", "");
+            if (AddSpaces)
+                text += " ";
+            return text;
+        }
+
+        /// <summary>Pastes after the paste gesture, when the copy and paste options allow it.</summary>
+        private void PasteOn(bool gesture)
+        {
+            if (CopyOn && gesture && SwitchHeld(PasteSwitch, cboPasteSwitch))
+                BeginInvoke((Action)Paste);
+        }
+
+        private void Paste()
+        {
+            if (PasteEsc)
+                PressKeys(Win32.VK_ESCAPE);
+            if (PasteOneByOne && pasteQueue.Count > 0)
+                Clipboard.SetText(pasteQueue.Dequeue());
+            PressKeys(Win32.VK_CONTROL, Win32.VK_V);
+        }
+
+        private void PlayAudio(string path)
+        {
+            if (File.Exists(path))
+            {
+                player.SoundLocation = path;
+                player.Play();
+            }
+        }
+
+        // 指针、音效与 GIF（待实现） *********************************************
+
         private void btnApplyHotSpots_Click(object sender, EventArgs e) { }
         private void btnDelUserMP_Click(object sender, EventArgs e) { }
         private void btnAddUserMP_Click(object sender, EventArgs e) { }
