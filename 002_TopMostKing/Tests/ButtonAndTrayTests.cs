@@ -81,19 +81,23 @@ namespace TopMostKing.Tests
     
 
         [Fact]
-        public void ClosedWritesTheSettingsAndTakesTheTrayIconTheHookAndTheApertureAway()
+        public void ClosedWritesTheSettingsAndTakesTheTrayIconTheHookThePointerTheGifAndTheApertureAway()
         {
             DeleteSettings();
             using (FormMain fm = StartBehindTheGate())
             {
                 Field<CheckBox>(fm, "chkAudioOn").Checked = true;
                 Field<CheckBox>(fm, "chkApertureOn").Checked = true;
+                Field<ComboBox>(fm, "cboIcons").SelectedIndex = 1;
+                Field<CheckBox>(fm, "chkIconOn").Checked = true;
                 var aperture = Field<ScreenClickHighlighter>(fm, "aperture");
                 IntPtr hook = Field<IntPtr>(fm, "mouseHook");
                 Call(fm, "FormMain_FormClosed", fm, new FormClosedEventArgs(CloseReason.ApplicationExitCall));
                 Assert.False(Field<NotifyIcon>(fm, "notifyIcon1").Visible);
                 Assert.False(Win32.UnhookWindowsHookEx(hook));   // already taken away
                 Assert.True(Field<bool>(aperture, "_disposed"));
+                Assert.Equal(0, StubCursor("id"));   // the system pointers are back
+                Assert.True(Field<FormGifPlayer>(fm, "fgp").IsDisposed);
                 Assert.Equal("true", System.Xml.Linq.XElement.Load(MruPath).Element("chkAudioOn").Value);
             }
         }

@@ -16,7 +16,7 @@ namespace TopMostKing.Tests
         private static uint time = 100000;
 
         /// <summary>Hands one mouse event to the program's hook; each event comes a second after the last unless told.</summary>
-        private static void Mouse(FormMain fm, int message, int x = 10, int y = 10, uint after = 1000)
+        internal static void Mouse(FormMain fm, int message, int x = 10, int y = 10, uint after = 1000)
         {
             var info = new Win32.MSLLHOOKSTRUCT { pt = new Win32.Point(x, y), time = time += after };
             IntPtr lParam = Marshal.AllocHGlobal(Marshal.SizeOf(info));
@@ -32,7 +32,7 @@ namespace TopMostKing.Tests
         }
 
         /// <summary>Runs the window's messages until the condition holds or a second passes.</summary>
-        private static bool Pump(Func<bool> condition)
+        internal static bool Pump(Func<bool> condition)
         {
             var watch = Stopwatch.StartNew();
             bool met;

@@ -5,6 +5,7 @@ using System.Linq;
 using System.Net;
 using System.Net.Sockets;
 using System.Reflection;
+using System.Runtime.InteropServices;
 using System.Text;
 using System.Threading;
 using System.Windows.Forms;
@@ -121,6 +122,21 @@ namespace TopMostKing.Tests
         public static readonly string MruDir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "TopMostKing");
         public static readonly string MruPath = Path.Combine(MruDir, "mru.xml");
 
+        /// <summary>Where the program and its built-in Cursors, Audios and Gifs are beside the tests.</summary>
+        public static readonly string BinDir = Path.GetDirectoryName(typeof(FormMain).Assembly.Location);
+
+        [DllImport("libdl.so.2")]
+        private static extern IntPtr dlopen(string file, int mode);
+
+        [DllImport("libdl.so.2")]
+        private static extern IntPtr dlsym(IntPtr handle, string name);
+
+        /// <summary>What the stand-in's last SetSystemCursor put in place: "id", "size" or "blank" (stubs/win32/user32.c).</summary>
+        public static int StubCursor(string what)
+        {
+            return Marshal.ReadInt32(dlsym(dlopen(Path.Combine(BinDir, "libuser32.so"), 2), "cursor_" + what));
+        }
+
         public static void DeleteSettings()
         {
             if (Directory.Exists(MruDir))
@@ -135,6 +151,7 @@ namespace TopMostKing.Tests
         {
             Program.fm = new FormMain { urlHome = urlHome, registered = true };
             Program.fm.Show();
+            Program.fm.instDir = BinDir;   // the start-up path is the test runner's folder here
             return Program.fm;
         }
 
