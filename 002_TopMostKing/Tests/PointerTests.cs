@@ -14,8 +14,6 @@ namespace TopMostKing.Tests
     /// <summary>The pointer, sound and GIF tabs: schemes, the system pointer, icons and hotspots, sounds and the GIF pointer.</summary>
     public class PointerTests
     {
-        private static T C<T>(FormMain fm, string name) => Field<T>(fm, name);
-
         /// <summary>A copy of a built-in file in a folder of its own, for the files that the code writes beside it.</summary>
         private static string CopyOfBuiltIn(string file)
         {
@@ -63,17 +61,17 @@ namespace TopMostKing.Tests
             DeleteSettings();
             using (FormMain fm = StartBehindTheGate())
             {
-                var cboIcons = C<ComboBox>(fm, "cboIcons");
-                Assert.Equal(new object[] { "经典", "醒目", "卡通" }, C<ComboBox>(fm, "cboGifs").Items.Cast<object>());
-                Assert.Equal(C<ComboBox>(fm, "cboAudios").Items.Cast<object>(), C<ComboBox>(fm, "cboAudios2").Items.Cast<object>());
+                var cboIcons = Field<ComboBox>(fm, "cboIcons");
+                Assert.Equal(new object[] { "经典", "醒目", "卡通" }, Field<ComboBox>(fm, "cboGifs").Items.Cast<object>());
+                Assert.Equal(Field<ComboBox>(fm, "cboAudios").Items.Cast<object>(), Field<ComboBox>(fm, "cboAudios2").Items.Cast<object>());
                 cboIcons.SelectedIndex = 1;
-                Assert.Equal(1, C<ComboBox>(fm, "cboGifs").SelectedIndex);
-                Assert.Equal(Path.Combine(BinDir, "Cursors/醒目_256.png"), C<TextBox>(fm, "txtIconPath4").Text);
-                Assert.Equal(new[] { 32, 64, 128, 256 }, C<Image[]>(fm, "icons").Select(icon => icon.Width));
-                Assert.Equal(new[] { 4m, 8, 16, 32 }, new[] { "nudYicon1", "nudYicon2", "nudYicon3", "nudYicon4" }.Select(n => C<NumericUpDown>(fm, n).Value));
-                Assert.Equal(Path.Combine(BinDir, "Audios/叮咚.wav"), C<TextBox>(fm, "txtAudioPath").Text);
-                Assert.Equal(24, C<NumericUpDown>(fm, "nudGifOffsetX").Value);
-                Assert.Equal(32, C<FormGifPlayer>(fm, "fgp").Gif.Width);
+                Assert.Equal(1, Field<ComboBox>(fm, "cboGifs").SelectedIndex);
+                Assert.Equal(Path.Combine(BinDir, "Cursors/醒目_256.png"), Field<TextBox>(fm, "txtIconPath4").Text);
+                Assert.Equal(new[] { 32, 64, 128, 256 }, Field<Image[]>(fm, "icons").Select(icon => icon.Width));
+                Assert.Equal(new[] { 4m, 8, 16, 32 }, new[] { "nudYicon1", "nudYicon2", "nudYicon3", "nudYicon4" }.Select(n => Field<NumericUpDown>(fm, n).Value));
+                Assert.Equal(Path.Combine(BinDir, "Audios/叮咚.wav"), Field<TextBox>(fm, "txtAudioPath").Text);
+                Assert.Equal(24, Field<NumericUpDown>(fm, "nudGifOffsetX").Value);
+                Assert.Equal(32, Field<FormGifPlayer>(fm, "fgp").Gif.Width);
             }
         }
 
@@ -83,18 +81,18 @@ namespace TopMostKing.Tests
             DeleteSettings();
             using (FormMain fm = StartBehindTheGate())
             {
-                C<ComboBox>(fm, "cboIcons").SelectedIndex = 2;
-                C<NumericUpDown>(fm, "nudXicon1").Value = 20;
+                Field<ComboBox>(fm, "cboIcons").SelectedIndex = 2;
+                Field<NumericUpDown>(fm, "nudXicon1").Value = 20;
                 fm.mruObj.Save();
             }
             using (FormMain fm = StartBehindTheGate())
             {
-                Assert.Equal(2, C<ComboBox>(fm, "cboIcons").SelectedIndex);
-                Assert.Equal(20, C<NumericUpDown>(fm, "nudXicon1").Value);
-                Assert.EndsWith("卡通_32.png", C<TextBox>(fm, "txtIconPath").Text);
+                Assert.Equal(2, Field<ComboBox>(fm, "cboIcons").SelectedIndex);
+                Assert.Equal(20, Field<NumericUpDown>(fm, "nudXicon1").Value);
+                Assert.EndsWith("卡通_32.png", Field<TextBox>(fm, "txtIconPath").Text);
                 Call(fm, "btnDefault_Click", fm, EventArgs.Empty);
-                Assert.Equal(0, C<NumericUpDown>(fm, "nudXicon1").Value);
-                Assert.EndsWith("经典_32.png", C<TextBox>(fm, "txtIconPath").Text);
+                Assert.Equal(0, Field<NumericUpDown>(fm, "nudXicon1").Value);
+                Assert.EndsWith("经典_32.png", Field<TextBox>(fm, "txtIconPath").Text);
             }
         }
 
@@ -108,14 +106,14 @@ namespace TopMostKing.Tests
             {
                 AddUserMP(fm, "我的");
                 Assert.True(File.Exists(Path.Combine(MruDir, "我的.tmk")));
-                Assert.Equal("我的", C<ComboBox>(fm, "cboIcons").SelectedItem);
+                Assert.Equal("我的", Field<ComboBox>(fm, "cboIcons").SelectedItem);
                 Call(fm, "btnImportUserMP_DragDrop", fm, Drop(DataFormats.FileDrop, new[] { imported }));
-                Assert.Equal(4, C<ComboBox>(fm, "cboGifs").SelectedIndex);
-                Assert.Equal(8, C<NumericUpDown>(fm, "nudXicon2").Value);   // the imported scheme's
+                Assert.Equal(4, Field<ComboBox>(fm, "cboGifs").SelectedIndex);
+                Assert.Equal(8, Field<NumericUpDown>(fm, "nudXicon2").Value);   // the imported scheme's
             }
             using (FormMain fm = StartBehindTheGate())
             {
-                var cboIcons = C<ComboBox>(fm, "cboIcons");
+                var cboIcons = Field<ComboBox>(fm, "cboIcons");
                 Assert.Equal(new object[] { "经典", "醒目", "卡通", "别人的", "我的" }, cboIcons.Items.Cast<object>());
                 cboIcons.SelectedIndex = 1;
                 Call(fm, "btnDelUserMP_Click", fm, EventArgs.Empty);   // a built-in scheme stays
@@ -124,7 +122,7 @@ namespace TopMostKing.Tests
                 Call(fm, "btnDelUserMP_Click", fm, EventArgs.Empty);
                 Assert.False(File.Exists(Path.Combine(MruDir, "我的.tmk")));
                 Assert.Equal(0, cboIcons.SelectedIndex);
-                Assert.Equal(4, C<ComboBox>(fm, "cboGifs").Items.Count);
+                Assert.Equal(4, Field<ComboBox>(fm, "cboGifs").Items.Count);
             }
         }
 
@@ -135,21 +133,21 @@ namespace TopMostKing.Tests
             string notTmk = CopyOfBuiltIn("Audios/啵.wav"), png = CopyOfBuiltIn("Cursors/卡通_64.png");
             using (FormMain fm = StartBehindTheGate())
             {
-                C<ComboBox>(fm, "cboIcons").SelectedIndex = 1;
+                Field<ComboBox>(fm, "cboIcons").SelectedIndex = 1;
                 string[] names = { "nudXicon1", "nudYicon2", "nudXicon3", "nudYicon4", "nudGifLag", "nudGifScale", "nudGifOpacity", "nudGifOffsetX", "nudGifOffsetY" };
                 decimal[] values = { 1, 2, 3, 4, 500, 50, 100, -10, 10 };
                 for (int i = 0; i < names.Length; i++)
-                    C<NumericUpDown>(fm, names[i]).Value = values[i];
-                C<TextBox>(fm, "txtIconPath2").Text = png;
-                C<TextBox>(fm, "txtAudioPath").Text = notTmk;
-                C<ComboBox>(fm, "cboGifShowMethods").SelectedIndex = 3;
+                    Field<NumericUpDown>(fm, names[i]).Value = values[i];
+                Field<TextBox>(fm, "txtIconPath2").Text = png;
+                Field<TextBox>(fm, "txtAudioPath").Text = notTmk;
+                Field<ComboBox>(fm, "cboGifShowMethods").SelectedIndex = 3;
                 AddUserMP(fm, "全部");
-                C<ComboBox>(fm, "cboIcons").SelectedIndex = 0;
-                C<ComboBox>(fm, "cboIcons").SelectedIndex = 3;
-                Assert.Equal(values, names.Select(n => C<NumericUpDown>(fm, n).Value));
-                Assert.Equal(png, C<TextBox>(fm, "txtIconPath2").Text);
-                Assert.Equal(notTmk, C<TextBox>(fm, "txtAudioPath").Text);
-                Assert.Equal(3, C<ComboBox>(fm, "cboGifShowMethods").SelectedIndex);
+                Field<ComboBox>(fm, "cboIcons").SelectedIndex = 0;
+                Field<ComboBox>(fm, "cboIcons").SelectedIndex = 3;
+                Assert.Equal(values, names.Select(n => Field<NumericUpDown>(fm, n).Value));
+                Assert.Equal(png, Field<TextBox>(fm, "txtIconPath2").Text);
+                Assert.Equal(notTmk, Field<TextBox>(fm, "txtAudioPath").Text);
+                Assert.Equal(3, Field<ComboBox>(fm, "cboGifShowMethods").SelectedIndex);
 
                 using (var closer = new DialogCloser())
                 {
@@ -157,7 +155,7 @@ namespace TopMostKing.Tests
                     Assert.True(Pump(() => closer.Messages.Count > 0));
                     Assert.Equal(new[] { TmkStrings.msgFileNotInTmkFormat }, closer.Messages);
                 }
-                Assert.Equal(4, C<ComboBox>(fm, "cboIcons").Items.Count);
+                Assert.Equal(4, Field<ComboBox>(fm, "cboIcons").Items.Count);
             }
         }
 
@@ -167,18 +165,18 @@ namespace TopMostKing.Tests
             DeleteSettings();
             using (FormMain fm = StartBehindTheGate())
             {
-                C<ComboBox>(fm, "cboIcons").SelectedIndex = 1;
-                C<ComboBox>(fm, "cboIconTypes").SelectedIndex = 1;
-                C<TrackBar>(fm, "tbIconDist").Value = 2;
-                C<CheckBox>(fm, "chkIconOn").Checked = true;
+                Field<ComboBox>(fm, "cboIcons").SelectedIndex = 1;
+                Field<ComboBox>(fm, "cboIconTypes").SelectedIndex = 1;
+                Field<TrackBar>(fm, "tbIconDist").Value = 2;
+                Field<CheckBox>(fm, "chkIconOn").Checked = true;
                 Assert.Equal(new[] { (int)Win32.OCR_IBEAM, 64, 0 }, new[] { StubCursor("id"), StubCursor("size"), StubCursor("blank") });
                 int[][] images = CurImages(File.ReadAllBytes(Path.Combine(MruDir, "TopMostKing.cur")));
                 Assert.Equal(new[] { new[] { 32, 32, 4, 4 }, new[] { 64, 64, 8, 8 }, new[] { 128, 128, 16, 16 }, new[] { 0, 0, 32, 32 } }, images);
-                C<TrackBar>(fm, "tbIconDist").Value = 0;
+                Field<TrackBar>(fm, "tbIconDist").Value = 0;
                 Assert.Equal(32, StubCursor("size"));   // the system's size
-                C<ComboBox>(fm, "cboIconTypes").SelectedIndex = 2;
+                Field<ComboBox>(fm, "cboIconTypes").SelectedIndex = 2;
                 Assert.Equal((int)Win32.OCR_HAND, StubCursor("id"));
-                C<CheckBox>(fm, "chkIconOn").Checked = false;
+                Field<CheckBox>(fm, "chkIconOn").Checked = false;
                 Assert.Equal(0, StubCursor("id"));
             }
         }
@@ -189,17 +187,17 @@ namespace TopMostKing.Tests
             DeleteSettings();
             using (FormMain fm = StartBehindTheGate())
             {
-                var pic = C<PictureBox>(fm, "picIcon4");
-                var x = C<NumericUpDown>(fm, "nudXicon4");
-                C<ComboBox>(fm, "cboIcons").SelectedIndex = 2;   // hotspot 128, 128 of 256 px
-                C<CheckBox>(fm, "chkIconOn").Checked = true;
-                C<CheckBox>(fm, "chkShowHotSpots").Checked = true;
+                var pic = Field<PictureBox>(fm, "picIcon4");
+                var x = Field<NumericUpDown>(fm, "nudXicon4");
+                Field<ComboBox>(fm, "cboIcons").SelectedIndex = 2;   // hotspot 128, 128 of 256 px
+                Field<CheckBox>(fm, "chkIconOn").Checked = true;
+                Field<CheckBox>(fm, "chkShowHotSpots").Checked = true;
                 Size box = pic.ClientSize;
                 Call(fm, "picIcon4_MouseClick", pic, new MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0));
                 Assert.Equal(128, x.Value);   // only the left button sets it
                 Call(fm, "picIcon4_MouseClick", pic, new MouseEventArgs(MouseButtons.Left, 1, box.Width / 4, box.Height, 0));
                 Assert.Equal(box.Width / 4 * 256 / box.Width, x.Value);
-                Assert.Equal(255, C<NumericUpDown>(fm, "nudYicon4").Value);   // the bottom edge, at most 255
+                Assert.Equal(255, Field<NumericUpDown>(fm, "nudYicon4").Value);   // the bottom edge, at most 255
 
                 using (var drawn = new Bitmap(box.Width, box.Height))
                 {
@@ -208,22 +206,22 @@ namespace TopMostKing.Tests
                     Assert.Equal(Color.Red.ToArgb(), drawn.GetPixel((int)(x.Value * box.Width / 256), box.Height - 2).ToArgb());
                 }
 
-                var menu = C<ContextMenuStrip>(fm, "cmsEnlargeIcon");
+                var menu = Field<ContextMenuStrip>(fm, "cmsEnlargeIcon");
                 OpenMenu(menu, pic);
-                Assert.True(C<ToolStripMenuItem>(fm, "tsmiCancelHsAdjustment").Enabled);
+                Assert.True(Field<ToolStripMenuItem>(fm, "tsmiCancelHsAdjustment").Enabled);
                 Image enlarged = null;
                 using (new DialogCloser(f => (enlarged = f.BackgroundImage) != null))
                     Call(fm, "tsmiEnlargeIcon_Click", fm, EventArgs.Empty);
-                Assert.Same(C<Image[]>(fm, "icons")[3], enlarged);
+                Assert.Same(Field<Image[]>(fm, "icons")[3], enlarged);
                 menu.Close();
                 Call(fm, "tsmiCancelHsAdjustment_Click", fm, EventArgs.Empty);
-                Assert.Equal(new[] { 128m, 128 }, new[] { x.Value, C<NumericUpDown>(fm, "nudYicon4").Value });
+                Assert.Equal(new[] { 128m, 128 }, new[] { x.Value, Field<NumericUpDown>(fm, "nudYicon4").Value });
 
                 Call(fm, "picIcon4_MouseClick", pic, new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
                 Call(fm, "btnApplyHotSpots_Click", fm, EventArgs.Empty);
                 Assert.Equal(new[] { 0, 0, 0, 0 }, CurImages(File.ReadAllBytes(Path.Combine(MruDir, "TopMostKing.cur")))[3]);
                 OpenMenu(menu, pic);
-                Assert.False(C<ToolStripMenuItem>(fm, "tsmiCancelHsAdjustment").Enabled);   // applied: nothing to put back
+                Assert.False(Field<ToolStripMenuItem>(fm, "tsmiCancelHsAdjustment").Enabled);   // applied: nothing to put back
                 menu.Close();
             }
         }
@@ -235,20 +233,20 @@ namespace TopMostKing.Tests
             string png = CopyOfBuiltIn("Cursors/醒目_64.png"), gif = CopyOfBuiltIn("Gifs/卡通.gif");
             using (FormMain fm = StartBehindTheGate())
             {
-                C<ComboBox>(fm, "cboIcons").SelectedIndex = 1;   // hotspots 8, 8 of 64 px and 16, 16 of 128 px
+                Field<ComboBox>(fm, "cboIcons").SelectedIndex = 1;   // hotspots 8, 8 of 64 px and 16, 16 of 128 px
                 DragEventArgs text = Drop(DataFormats.Text, "x"), file = Drop(DataFormats.FileDrop, new[] { png });
                 Call(fm, "txtIconPath2_DragEnter", fm, text);
                 Call(fm, "txtIconPath2_DragEnter", fm, file);
                 Assert.Equal(new[] { DragDropEffects.None, DragDropEffects.Copy }, new[] { text.Effect, file.Effect });
                 Call(fm, "txtIconPath2_DragDrop", fm, file);
                 Call(fm, "txtGifPath_DragDrop", fm, Drop(DataFormats.FileDrop, new[] { gif }));
-                Assert.Equal(png, C<TextBox>(fm, "txtIconPath2").Text);
+                Assert.Equal(png, Field<TextBox>(fm, "txtIconPath2").Text);
 
-                var menu = C<ContextMenuStrip>(fm, "cmsTxtIconPath");
-                var generate = C<ToolStripMenuItem>(fm, "tsmiGenerateCurFile");
+                var menu = Field<ContextMenuStrip>(fm, "cmsTxtIconPath");
+                var generate = Field<ToolStripMenuItem>(fm, "tsmiGenerateCurFile");
                 foreach (string box in new[] { "txtIconPath2", "txtGifPath", "txtAudioPath" })
                 {
-                    OpenMenu(menu, C<TextBox>(fm, box));
+                    OpenMenu(menu, Field<TextBox>(fm, box));
                     Assert.Equal(box != "txtAudioPath", generate.Enabled);
                     generate.PerformClick();
                     menu.Close();
@@ -268,12 +266,12 @@ namespace TopMostKing.Tests
             DeleteSettings();
             using (FormMain fm = StartBehindTheGate())
             {
-                C<ComboBox>(fm, "cboAudios2").SelectedIndex = 2;
-                Assert.Equal(Path.Combine(BinDir, "Audios", "水滴.wav"), C<TextBox>(fm, "txtAudioPath2").Text);
+                Field<ComboBox>(fm, "cboAudios2").SelectedIndex = 2;
+                Assert.Equal(Path.Combine(BinDir, "Audios", "水滴.wav"), Field<TextBox>(fm, "txtAudioPath2").Text);
                 Call(fm, "btnPlayAudio2_Click", fm, EventArgs.Empty);
-                Assert.Equal(C<TextBox>(fm, "txtAudioPath2").Text, C<SoundPlayer>(fm, "player").SoundLocation);
-                C<ComboBox>(fm, "cboAudios").SelectedIndex = 3;
-                Assert.Equal(Path.Combine(BinDir, "Audios", "啵.wav"), C<TextBox>(fm, "txtAudioPath").Text);
+                Assert.Equal(Field<TextBox>(fm, "txtAudioPath2").Text, Field<SoundPlayer>(fm, "player").SoundLocation);
+                Field<ComboBox>(fm, "cboAudios").SelectedIndex = 3;
+                Assert.Equal(Path.Combine(BinDir, "Audios", "啵.wav"), Field<TextBox>(fm, "txtAudioPath").Text);
             }
         }
 
@@ -283,11 +281,11 @@ namespace TopMostKing.Tests
             DeleteSettings();
             using (FormMain fm = StartBehindTheGate())
             {
-                var fgp = C<FormGifPlayer>(fm, "fgp");
-                C<ComboBox>(fm, "cboIcons").SelectedIndex = 1;   // a GIF of 32 px, offset 24, 24
-                C<ComboBox>(fm, "cboGifShowMethods").SelectedIndex = 2;
-                C<NumericUpDown>(fm, "nudGifScale").Value = 50;
-                C<NumericUpDown>(fm, "nudGifLag").Value = 300;
+                var fgp = Field<FormGifPlayer>(fm, "fgp");
+                Field<ComboBox>(fm, "cboIcons").SelectedIndex = 1;   // a GIF of 32 px, offset 24, 24
+                Field<ComboBox>(fm, "cboGifShowMethods").SelectedIndex = 2;
+                Field<NumericUpDown>(fm, "nudGifScale").Value = 50;
+                Field<NumericUpDown>(fm, "nudGifLag").Value = 300;
                 Mouse(fm, Win32.WM_LBUTTONDOWN, 100, 50);
                 Assert.Equal(new Rectangle(124, 74, 16, 16), fgp.Bounds);
                 Assert.True(fgp.Visible);
@@ -309,9 +307,9 @@ namespace TopMostKing.Tests
             DeleteSettings();
             using (FormMain fm = StartBehindTheGate())
             {
-                var fgp = C<FormGifPlayer>(fm, "fgp");
-                var methods = C<ComboBox>(fm, "cboGifShowMethods");
-                C<ComboBox>(fm, "cboIcons").SelectedIndex = 1;
+                var fgp = Field<FormGifPlayer>(fm, "fgp");
+                var methods = Field<ComboBox>(fm, "cboGifShowMethods");
+                Field<ComboBox>(fm, "cboIcons").SelectedIndex = 1;
                 int[] events = { Win32.WM_LBUTTONDOWN, Win32.WM_RBUTTONDOWN, Win32.WM_MBUTTONDOWN, Win32.WM_MOUSEMOVE };
                 var shows = new[] { "....", "", "L...", ".R..", "..M.", "LRM.", "...V" };
                 for (int method = 0; method < 7; method++)

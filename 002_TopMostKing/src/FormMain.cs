@@ -613,11 +613,6 @@ namespace TopMostKing
         private NumericUpDown[] HotSpotXs => new[] { nudXicon1, nudXicon2, nudXicon3, nudXicon4 };
         private NumericUpDown[] HotSpotYs => new[] { nudYicon1, nudYicon2, nudYicon3, nudYicon4 };
 
-        private decimal[] HotSpots()
-        {
-            return HotSpotXs.Concat(HotSpotYs).Select(nud => nud.Value).ToArray();
-        }
-
         private void btnApplyHotSpots_Click(object sender, EventArgs e)
         {
             hotSpotsBefore = null;
@@ -689,7 +684,7 @@ namespace TopMostKing
             if (icons[i] == null || e.Button != MouseButtons.Left)
                 return;
             if (hotSpotsBefore == null)
-                hotSpotsBefore = HotSpots();
+                hotSpotsBefore = HotSpotXs.Concat(HotSpotYs).Select(nud => nud.Value).ToArray();
             Size box = IconPics[i].ClientSize;
             HotSpotXs[i].Value = Math.Min(HotSpotXs[i].Maximum, e.X * icons[i].Width / box.Width);
             HotSpotYs[i].Value = Math.Min(HotSpotYs[i].Maximum, e.Y * icons[i].Height / box.Height);
@@ -818,11 +813,6 @@ namespace TopMostKing
 
         private void ImportUserMP(string path)
         {
-            if (!IsFileInTmkFormat(path))
-            {
-                MessageBox.Show(this, TmkStrings.msgFileNotInTmkFormat, TmkStrings.msgInfo, MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
-                return;
-            }
             string name = Path.GetFileNameWithoutExtension(path);
             File.Copy(path, Path.Combine(mruDir, name + ".tmk"), true);
             AddUserMP(name);
