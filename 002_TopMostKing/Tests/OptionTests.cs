@@ -26,7 +26,9 @@ namespace TopMostKing.Tests
                 Field<CheckBox>(fm, "chkCopyOn").Checked = true;
                 Field<ComboBox>(fm, "cboPaste").SelectedIndex = 2;
                 Field<NumericUpDown>(fm, "nudLmbLag").Value = 500;
+                Field<CheckBox>(fm, "chkCopySwitch").Checked = true;
                 Field<CheckBox>(fm, "chkCopyEsc").Checked = true;
+                Field<CheckBox>(fm, "chkPasteEsc").Checked = true;
                 Field<CheckBox>(fm, "chkRemoveNewLines").Checked = true;
                 Deactivate(fm);
             }
@@ -39,14 +41,15 @@ namespace TopMostKing.Tests
                 Assert.False(Field<CheckBox>(fm, "chkTmkOn").Checked);
                 Assert.False(fm.TmkOn);
                 Assert.True(fm.CopyOn);
-                Assert.True(fm.CopyEsc);
+                Assert.True(fm.CopySwitch && fm.CopyEsc && fm.PasteEsc);
+                Assert.True(Field<CheckBox>(fm, "chkCopyEsc").Checked && Field<CheckBox>(fm, "chkPasteEsc").Checked);
                 Assert.True(fm.RemoveNewLines);
                 Assert.Equal(2, Field<ComboBox>(fm, "cboPaste").SelectedIndex);
                 Assert.Equal(500, Field<NumericUpDown>(fm, "nudLmbLag").Value);
 
                 Field<Button>(fm, "btnDefault").PerformClick();
                 Assert.True(fm.TmkOn);
-                Assert.False(fm.CopyOn || fm.CopyEsc || fm.RemoveNewLines);
+                Assert.False(fm.CopyOn || fm.CopySwitch || fm.CopyEsc || fm.PasteEsc || fm.RemoveNewLines);
                 Assert.Equal(200, Field<NumericUpDown>(fm, "nudLmbLag").Value);
             }
             saved = XElement.Load(MruPath);

@@ -83,13 +83,16 @@ namespace TopMostKing.Tests
             {
                 Field<ComboBox>(fm, "cboIcons").SelectedIndex = 2;
                 Field<NumericUpDown>(fm, "nudXicon1").Value = 20;
+                Field<NumericUpDown>(fm, "nudYicon4").Value = 200;
+                Field<TextBox>(fm, "txtIconPath2").Text = Path.Combine(BinDir, "Cursors/醒目_64.png");
                 fm.mruObj.Save();
             }
             using (FormMain fm = StartBehindTheGate())
             {
                 Assert.Equal(2, Field<ComboBox>(fm, "cboIcons").SelectedIndex);
-                Assert.Equal(20, Field<NumericUpDown>(fm, "nudXicon1").Value);
+                Assert.Equal(new[] { 20m, 16, 128, 200 }, new[] { "nudXicon1", "nudYicon1", "nudXicon4", "nudYicon4" }.Select(n => Field<NumericUpDown>(fm, n).Value));
                 Assert.EndsWith("卡通_32.png", Field<TextBox>(fm, "txtIconPath").Text);
+                Assert.EndsWith("醒目_64.png", Field<TextBox>(fm, "txtIconPath2").Text);
                 Call(fm, "btnDefault_Click", fm, EventArgs.Empty);
                 Assert.Equal(0, Field<NumericUpDown>(fm, "nudXicon1").Value);
                 Assert.EndsWith("经典_32.png", Field<TextBox>(fm, "txtIconPath").Text);

@@ -108,12 +108,16 @@ namespace TopMostKing
             };
         }
 
-        /// <summary>Puts each option's stored value, or its default, into its control, whose handler takes it up.</summary>
+        /// <summary>
+        /// Puts each option's stored value, or its default, into its control, whose handler takes it up.
+        /// The stored values are all read first: a handler writes into the Mru elements of other options.
+        /// </summary>
         private void LoadOptions(bool defaults)
         {
+            XElement saved = new XElement(mruObj.mruXElem);
             foreach (KeyValuePair<Control, object> option in OptionDefaults())
             {
-                XElement stored = defaults ? null : mruObj.mruXElem.Element(option.Key.Name);
+                XElement stored = defaults ? null : saved.Element(option.Key.Name);
                 if (stored == null && option.Value == null)
                     continue;
                 if (option.Key is CheckBox chk)
