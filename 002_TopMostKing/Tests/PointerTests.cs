@@ -111,13 +111,16 @@ namespace TopMostKing.Tests
                 Assert.True(File.Exists(Path.Combine(MruDir, "我的.tmk")));
                 Assert.Equal("我的", Field<ComboBox>(fm, "cboIcons").SelectedItem);
                 Call(fm, "btnImportUserMP_DragDrop", fm, Drop(DataFormats.FileDrop, new[] { imported }));
-                Assert.Equal(4, Field<ComboBox>(fm, "cboGifs").SelectedIndex);
+                Assert.Equal("别人的", Field<ComboBox>(fm, "cboGifs").SelectedItem);   // in its sorted place, before 我的
+                Assert.Equal(3, Field<ComboBox>(fm, "cboIcons").SelectedIndex);
                 Assert.Equal(8, Field<NumericUpDown>(fm, "nudXicon2").Value);   // the imported scheme's
+                fm.mruObj.Save();
             }
             using (FormMain fm = StartBehindTheGate())
             {
                 var cboIcons = Field<ComboBox>(fm, "cboIcons");
                 Assert.Equal(new object[] { "经典", "醒目", "卡通", "别人的", "我的" }, cboIcons.Items.Cast<object>());
+                Assert.Equal("别人的", cboIcons.SelectedItem);   // the one chosen at exit
                 cboIcons.SelectedIndex = 1;
                 Call(fm, "btnDelUserMP_Click", fm, EventArgs.Empty);   // a built-in scheme stays
                 Assert.Equal(5, cboIcons.Items.Count);

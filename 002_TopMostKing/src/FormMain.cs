@@ -798,10 +798,17 @@ namespace TopMostKing
         {
             if (!cboIcons.Items.Contains(name))
             {
-                cboIcons.Items.Add(name);
-                cboGifs.Items.Add(name);
+                int at = builtInMPs;   // its sorted place, as the start lists the user schemes
+                while (at < cboIcons.Items.Count && string.Compare((string)cboIcons.Items[at], name) < 0)
+                    at++;
+                cboIcons.Items.Insert(at, name);
+                cboGifs.Items.Insert(at, name);
             }
-            cboIcons.SelectedIndex = cboIcons.Items.IndexOf(name);
+            int index = cboIcons.Items.IndexOf(name);
+            if (cboIcons.SelectedIndex == index)   // Mono keeps the index over an insert, with no event
+                cboIcons_SelectedIndexChanged(cboIcons, EventArgs.Empty);
+            else
+                cboIcons.SelectedIndex = index;
         }
 
         private void btnDelUserMP_Click(object sender, EventArgs e)
