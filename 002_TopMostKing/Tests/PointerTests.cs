@@ -261,8 +261,16 @@ namespace TopMostKing.Tests
                 byte[] ani = File.ReadAllBytes(Path.ChangeExtension(gif, ".ani"));
                 Assert.Equal("RIFFACONanih", string.Concat(new[] { 0, 8, 12 }.Select(i => System.Text.Encoding.ASCII.GetString(ani, i, 4))));
                 Assert.Equal(2, BitConverter.ToInt32(ani, 24));   // the GIF's two frames
+                int rate = Enumerable.Range(0, ani.Length - 4).First(i => System.Text.Encoding.ASCII.GetString(ani, i, 4) == "rate");
+                Assert.Equal(new[] { 6, 6, 6 }, new[] { 48, rate + 8, rate + 12 }.Select(i => BitConverter.ToInt32(ani, i)));   // 10/100 s in jiffies
                 int fram = Enumerable.Range(0, ani.Length - 4).First(i => System.Text.Encoding.ASCII.GetString(ani, i, 4) == "fram");
-                Assert.Equal(new[] { new[] { 128, 128, 16, 16 } }, CurImages(ani, fram + 4));
+                int frame = 22 + 40 + 128 * 128 * 4 + 128 * 16;   // a 128-px cursor with its mask
+                foreach (int icon in new[] { fram + 4, fram + 12 + frame })
+                {
+                    Assert.Equal("icon", System.Text.Encoding.ASCII.GetString(ani, icon, 4));
+                    Assert.Equal(frame, BitConverter.ToInt32(ani, icon + 4));
+                    Assert.Equal(new[] { new[] { 128, 128, 16, 16 } }, CurImages(ani, icon + 8));
+                }
             }
         }
 

@@ -56,7 +56,7 @@ namespace TopMostKing {
 
 	public class GifToAniConverter2 {
 		private const int ANI_HEADER_SIZE = 36;
-		private const int DEFAULT_FRAME_DELAY = 100;
+		private const int DEFAULT_FRAME_DELAY = 6;
 		private const ushort CURSOR_TYPE = 2;
 		private const uint ANI_ATTRIBUTES = 3;
 
@@ -124,12 +124,17 @@ namespace TopMostKing {
 							gif.SelectActiveFrame(System.Drawing.Imaging.FrameDimension.Time, i);
 
 							using (System.Drawing.Bitmap originalBitmap = new System.Drawing.Bitmap(gif)) {
+								// Each frame goes in its own "icon" chunk, whose size is patched
+								// once the frame is written.
+								long iconPosition = ms.Position;
+								WriteChunkHeader(writer, "icon", 0);
 								// Every frame is scaled into a 128x128 canvas. The hotspot is
 								// written as given and is not scaled along with the frame.
 								WriteCursorFrame(
 									writer,
 									ResizeBitmap(originalBitmap, 128, 128),
 									hotspot);
+								UpdateChunkSize(ms, iconPosition + 4, (uint)(ms.Length - iconPosition - 8));
 							}
 						}
 
@@ -284,10 +289,10 @@ namespace TopMostKing {
 
 				int[] delays = new int[frameCount];
 				for (int i = 0; i < delays.Length; i++) {
-					// GIF frame delays are stored in hundredths of a second, so each value is
-					// multiplied by 10 to give milliseconds, with 1 as the floor. Example: a
-					// stored 5 becomes 50 ms.
-					delays[i] = System.Math.Max(1, System.BitConverter.ToInt32(item.Value, i * 4) * 10);
+					// GIF frame delays are stored in hundredths of a second, and the ANI rates
+					// count jiffies (1/60 s), so each value is multiplied by 60/100, with 1 as
+					// the floor. Example: a stored 10 becomes 6 jiffies.
+					delays[i] = System.Math.Max(1, System.BitConverter.ToInt32(item.Value, i * 4) * 60 / 100);
 				}
 				return delays;
 			}
