@@ -1,6 +1,7 @@
 Imports QuateVia
 
-' A small program that uses QuateVia: the start-up registration gate, then the About dialog.
+' A small program that uses QuateVia: the About dialog, then the start-up registration gate (whose
+' Application.Exit, when it is closed unregistered, would close a dialog opened after it at once).
 Module Program
     Sub Main()
         RegTry.ProductName = "示例程序"
@@ -9,7 +10,7 @@ Module Program
         RegTry.ProductSiteText = "www.vendor.example"
         RegTry.ProductSiteLink = "http://www.vendor.example"
         Dim rt As New RegTry()
-        rt.ShowRegFormBeforeLogin()
         rt.ShowAboutForm()
+        rt.ShowRegFormBeforeLogin()
     End Sub
 End Module
