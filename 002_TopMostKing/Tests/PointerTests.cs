@@ -257,7 +257,10 @@ namespace TopMostKing.Tests
                     generate.PerformClick();
                     menu.Close();
                 }
-                Assert.Equal(new[] { new[] { 0, 0, 32, 32 } }, CurImages(File.ReadAllBytes(Path.ChangeExtension(png, ".cur"))));
+                byte[] cur = File.ReadAllBytes(Path.ChangeExtension(png, ".cur"));
+                Assert.Equal(new[] { new[] { 0, 0, 32, 32 } }, CurImages(cur));
+                int image = 40 + 256 * 256 * 4 + 256 * 32;   // a 256-px image with its mask
+                Assert.Equal(new[] { image, 22, 22 + image }, new[] { BitConverter.ToInt32(cur, 14), BitConverter.ToInt32(cur, 18), cur.Length });
                 byte[] ani = File.ReadAllBytes(Path.ChangeExtension(gif, ".ani"));
                 Assert.Equal("RIFFACONanih", string.Concat(new[] { 0, 8, 12 }.Select(i => System.Text.Encoding.ASCII.GetString(ani, i, 4))));
                 Assert.Equal(2, BitConverter.ToInt32(ani, 24));   // the GIF's two frames

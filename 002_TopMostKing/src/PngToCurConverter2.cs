@@ -12,8 +12,7 @@ namespace TopMostKing
         {
             using (Bitmap bitmap = new Bitmap(pngPath))
             {
-                Bitmap resizedBitmap = ResizeBitmap(bitmap, 256, 256);
-
+                using (Bitmap resizedBitmap = ResizeBitmap(bitmap, 256, 256))
                 using (FileStream fs = new FileStream(curPath, FileMode.Create))
                 {
                     WriteCurHeader(fs, new[] { resizedBitmap }, new[] { hotspot256 });
@@ -54,10 +53,9 @@ namespace TopMostKing
         {
             using (Bitmap bitmap = new Bitmap(pngPath))
             {
-                Bitmap resizedBitmap32 = ResizeBitmap(bitmap, 32, 32);
-                Bitmap resizedBitmap64 = ResizeBitmap(bitmap, 64, 64);
-                Bitmap resizedBitmap128 = ResizeBitmap(bitmap, 128, 128);
-
+                using (Bitmap resizedBitmap32 = ResizeBitmap(bitmap, 32, 32))
+                using (Bitmap resizedBitmap64 = ResizeBitmap(bitmap, 64, 64))
+                using (Bitmap resizedBitmap128 = ResizeBitmap(bitmap, 128, 128))
                 using (FileStream fs = new FileStream(curPath, FileMode.Create))
                 {
                     WriteCurHeader(fs, new[] { resizedBitmap32, resizedBitmap64, resizedBitmap128 }, new[] { hotspot32, hotspot64, hotspot128 });
@@ -99,10 +97,10 @@ namespace TopMostKing
             {
                 // Icon Directory Entry
                 WriteIconDirectoryEntry(fs, bitmaps[i], hotspots[i], offset);
-                // Each image's data starts right after the previous one: a 40-byte header plus 4
-                // bytes per pixel. For 32, 64 and 128 pixel images that gives offsets 54, 4190 and
-                // 20614.
-                offset += 40 + (bitmaps[i].Width * bitmaps[i].Height * 4);
+                // Each image's data starts right after the previous one: a 40-byte header, 4 bytes
+                // per pixel and the AND mask. For 32, 64 and 128 pixel images that gives offsets 54,
+                // 4318 and 21254.
+                offset += 40 + (bitmaps[i].Width * bitmaps[i].Height * 4) + MaskSize(bitmaps[i].Width, bitmaps[i].Height);
             }
         }
 
@@ -119,7 +117,7 @@ namespace TopMostKing
             fs.Write(BitConverter.GetBytes((ushort)hotspot.X), 0, 2); // Hotspot X
             fs.Write(BitConverter.GetBytes((ushort)hotspot.Y), 0, 2); // Hotspot Y
 
-            int imageSize = 40 + (bitmap.Width * bitmap.Height * 4); // Total size of the image data
+            int imageSize = 40 + (bitmap.Width * bitmap.Height * 4) + MaskSize(bitmap.Width, bitmap.Height); // Total size of the image data
             fs.Write(BitConverter.GetBytes(imageSize), 0, 4);
             fs.Write(BitConverter.GetBytes(offset), 0, 4);
         }
@@ -174,6 +172,14 @@ namespace TopMostKing
             }
 
             fs.Write(flippedBytes, 0, flippedBytes.Length);
+            // The AND mask follows the colour rows: 1 bit a pixel, each row padded to 4 bytes. All
+            // zero, so the alpha channel alone decides what shows.
+            fs.Write(new byte[MaskSize(width, height)], 0, MaskSize(width, height));
+        }
+
+        private static int MaskSize(int width, int height)
+        {
+            return ((width + 31) / 32) * 4 * height;
         }
     }
 }
