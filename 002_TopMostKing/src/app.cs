@@ -123,7 +123,8 @@ namespace TopMostKing {
 							// to be taken right after its select.
 							gif.SelectActiveFrame(System.Drawing.Imaging.FrameDimension.Time, i);
 
-							using (System.Drawing.Bitmap originalBitmap = new System.Drawing.Bitmap(gif)) {
+							using (System.Drawing.Bitmap originalBitmap = new System.Drawing.Bitmap(gif))
+							using (System.Drawing.Bitmap resizedBitmap = ResizeBitmap(originalBitmap, 128, 128)) {
 								// Each frame goes in its own "icon" chunk, whose size is patched
 								// once the frame is written.
 								long iconPosition = ms.Position;
@@ -132,7 +133,7 @@ namespace TopMostKing {
 								// written as given and is not scaled along with the frame.
 								WriteCursorFrame(
 									writer,
-									ResizeBitmap(originalBitmap, 128, 128),
+									resizedBitmap,
 									hotspot);
 								UpdateChunkSize(ms, iconPosition + 4, (uint)(ms.Length - iconPosition - 8));
 							}
@@ -189,7 +190,7 @@ namespace TopMostKing {
 				writer.Write((ushort)hotspot.Y);        // hotspot y
 
 				// DIB头
-				writer.Write(bitmap.Width * bitmap.Height * 4 + 40); // size
+				writer.Write(bitmap.Width * bitmap.Height * 4 + 40 + (((bitmap.Width + 31) / 32) * 4) * bitmap.Height); // size, with the mask
 				writer.Write(22);                       // offset
 				writer.Write(40);                       // biSize
 				writer.Write(bitmap.Width);             // width
