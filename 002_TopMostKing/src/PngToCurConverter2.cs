@@ -174,7 +174,8 @@ namespace TopMostKing
             fs.Write(flippedBytes, 0, flippedBytes.Length);
             // The AND mask follows the colour rows: 1 bit a pixel, each row padded to 4 bytes. All
             // zero, so the alpha channel alone decides what shows.
-            fs.Write(new byte[MaskSize(width, height)], 0, MaskSize(width, height));
+            byte[] maskBytes = new byte[MaskSize(width, height)];
+            fs.Write(maskBytes, 0, maskBytes.Length);
         }
 
         private static int MaskSize(int width, int height)

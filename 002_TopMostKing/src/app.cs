@@ -190,7 +190,8 @@ namespace TopMostKing {
 				writer.Write((ushort)hotspot.Y);        // hotspot y
 
 				// DIB头
-				writer.Write(bitmap.Width * bitmap.Height * 4 + 40 + (((bitmap.Width + 31) / 32) * 4) * bitmap.Height); // size, with the mask
+				int maskSize = (((bitmap.Width + 31) / 32) * 4) * bitmap.Height;
+				writer.Write(bitmap.Width * bitmap.Height * 4 + 40 + maskSize); // size, with the mask
 				writer.Write(22);                       // offset
 				writer.Write(40);                       // biSize
 				writer.Write(bitmap.Width);             // width
@@ -222,7 +223,6 @@ namespace TopMostKing {
 				}
 
 				// 写入掩码（全0）
-				int maskSize = (((bitmap.Width + 31) / 32) * 4) * bitmap.Height;
 				writer.Write(new byte[maskSize]);
 			}
 		}
