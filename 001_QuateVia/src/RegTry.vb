@@ -60,7 +60,7 @@ Public Class RegTry
 
     Public Sub New()
         InitVars()
-        Evrazo.rt = Me
+        Globals.rt = Me
     End Sub
 
     Private Sub OnLoginResultEX(ByVal loginInfo As StringBuilder)

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Holds the current RegTry (set by its constructor).
 ''' </summary>
-Friend Module Evrazo
+Friend Module Globals
     Friend rt As RegTry
 End Module
