@@ -76,16 +76,15 @@ Public Class RegTry
     Public Function LidInit() As Integer
         Dim appInfoStr As String = "{""appid"":""YOUR_APP_ID"",""mchId"":""YOUR_MCH_ID"",""key"":""YOUR_PRIVATE_KEY""}"
         Dim appInfo = New StringBuilder(appInfoStr)
-        Dim ret As Integer = LYSDK_LidInit(appInfo, Me.LoginDelegate, Me.LogoutDelegate)
-        Return ret
+        Return LYSDK_LidInit(appInfo, Me.LoginDelegate, Me.LogoutDelegate)
     End Function
 
     Public Sub LidClose()
-        Dim ret As Integer = LYSDK_LidClose()
+        LYSDK_LidClose()
     End Sub
 
     Public Sub LidGetLoginStatus(ByVal loginInfo As StringBuilder, ByVal len As Integer)
-        Dim ret As Integer = LYSDK_LidGetLoginStatus(loginInfo, len)
+        LYSDK_LidGetLoginStatus(loginInfo, len)
     End Sub
 
     Public Sub LidLogin(ByVal hwnd As IntPtr)
@@ -101,7 +100,7 @@ Public Class RegTry
     End Sub
 
     Public Sub LidLogout()
-        Dim ret As Integer = LYSDK_LidLogout()
+        LYSDK_LidLogout()
     End Sub
 
     Private Sub UpdateLidLoginInfo(ByVal errorCode As Integer)
