@@ -360,7 +360,7 @@ namespace TopMostKing {
             resources.ApplyResources(this.chkCtrlMMB, "chkCtrlMMB");
             this.chkCtrlMMB.Name = "chkCtrlMMB";
             this.chkCtrlMMB.UseVisualStyleBackColor = true;
-            this.chkCtrlMMB.CheckedChanged += new System.EventHandler(this.chkCtrlLMB_CheckedChanged);
+            this.chkCtrlMMB.CheckedChanged += new System.EventHandler(this.chkCtrlMMB_CheckedChanged);
             // 
             // chkRemoveSpaces
             // 
@@ -1133,7 +1133,7 @@ namespace TopMostKing {
             resources.ApplyResources(this.btnHomePage, "btnHomePage");
             this.btnHomePage.Name = "btnHomePage";
             this.btnHomePage.UseVisualStyleBackColor = true;
-            this.btnHomePage.Click += new System.EventHandler(this.button1_Click);
+            this.btnHomePage.Click += new System.EventHandler(this.btnHomePage_Click);
             // 
             // btnGuide
             // 

@@ -192,7 +192,7 @@ namespace TopMostKing
             mruObj.SetOption(chkTmkOn.Name, TmkOn);
         }
 
-        private void chkCtrlLMB_CheckedChanged(object sender, EventArgs e)
+        private void chkCtrlMMB_CheckedChanged(object sender, EventArgs e)
         {
             CtrlMMB = chkCtrlMMB.Checked;
             mruObj.SetOption(chkCtrlMMB.Name, CtrlMMB);
@@ -302,7 +302,7 @@ namespace TopMostKing
 
         // 按钮 *****************************************************************
 
-        private void button1_Click(object sender, EventArgs e)
+        private void btnHomePage_Click(object sender, EventArgs e)
         {
             OpenPage(urlHome + "/prod_tmk/ch/index.html");
         }
