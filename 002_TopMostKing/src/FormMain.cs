@@ -1103,21 +1103,19 @@ namespace TopMostKing
                 exFbTitle = "导入鼠标指针图标";
             }
 
-            OpenFileDialog tmpp = openFileDialog1;
-
-            tmpp.Filter = exFilter + " (*.tmk)|*.tmk|" + exAll + " (*.*)|*.*";
+            openFileDialog1.Filter = exFilter + " (*.tmk)|*.tmk|" + exAll + " (*.*)|*.*";
             // An empty fdDir means nothing has been imported yet, so the dialog opens in the
             // install's Cursors folder.
-            tmpp.InitialDirectory = fdDir == "" ? Path.Combine(instDir, "Cursors") : fdDir;
-            tmpp.FileName = "";
-            tmpp.Title = exFbTitle;
+            openFileDialog1.InitialDirectory = fdDir == "" ? Path.Combine(instDir, "Cursors") : fdDir;
+            openFileDialog1.FileName = "";
+            openFileDialog1.Title = exFbTitle;
 
-            if (DialogResult.OK == tmpp.ShowDialog()) //OK do
+            if (DialogResult.OK == openFileDialog1.ShowDialog()) //OK do
             {
-                ImportUserMP(tmpp.FileName);
+                ImportUserMP(openFileDialog1.FileName);
                 // The folder is remembered only after a confirmed import so the next dialog
                 // reopens there.
-                fdDir = Path.GetDirectoryName(tmpp.FileName);
+                fdDir = Path.GetDirectoryName(openFileDialog1.FileName);
             }
         }
 
