@@ -8,49 +8,49 @@ namespace TopMostKing {
 		public static string Encrypt(string plainText, string passPhrase, string saltValue, int passwordIterations, string initVector, int keySize) {
 			// The IV is the ASCII bytes of initVector, and it must be 16 bytes to match Rijndael's
 			// default 128-bit block.
-			byte[] bytes = System.Text.Encoding.ASCII.GetBytes(initVector);
-			byte[] bytes2 = System.Text.Encoding.ASCII.GetBytes(saltValue);
-			byte[] bytes3 = System.Text.Encoding.UTF8.GetBytes(plainText);
+			byte[] initVectorBytes = System.Text.Encoding.ASCII.GetBytes(initVector);
+			byte[] saltValueBytes = System.Text.Encoding.ASCII.GetBytes(saltValue);
+			byte[] plainTextBytes = System.Text.Encoding.UTF8.GetBytes(plainText);
 			// Encrypt and Decrypt must be given the same passphrase, salt, iteration count, IV and
 			// key size, or the key will differ and decryption fails or returns garbage. keySize is
 			// in bits, so 256 gives a 32-byte key.
-			System.Security.Cryptography.Rfc2898DeriveBytes rfc2898DeriveBytes = new System.Security.Cryptography.Rfc2898DeriveBytes(passPhrase, bytes2, passwordIterations);
-			byte[] bytes4 = rfc2898DeriveBytes.GetBytes(keySize / 8);
+			System.Security.Cryptography.Rfc2898DeriveBytes rfc2898DeriveBytes = new System.Security.Cryptography.Rfc2898DeriveBytes(passPhrase, saltValueBytes, passwordIterations);
+			byte[] keyBytes = rfc2898DeriveBytes.GetBytes(keySize / 8);
 			System.Security.Cryptography.RijndaelManaged rijndaelManaged = new System.Security.Cryptography.RijndaelManaged();
 			rijndaelManaged.Mode = System.Security.Cryptography.CipherMode.CBC;
-			System.Security.Cryptography.ICryptoTransform transform = rijndaelManaged.CreateEncryptor(bytes4, bytes);
+			System.Security.Cryptography.ICryptoTransform transform = rijndaelManaged.CreateEncryptor(keyBytes, initVectorBytes);
 			System.IO.MemoryStream memoryStream = new System.IO.MemoryStream();
 			System.Security.Cryptography.CryptoStream cryptoStream = new System.Security.Cryptography.CryptoStream(memoryStream, transform, System.Security.Cryptography.CryptoStreamMode.Write);
-			cryptoStream.Write(bytes3, 0, bytes3.Length);
+			cryptoStream.Write(plainTextBytes, 0, plainTextBytes.Length);
 			// FlushFinalBlock writes the last padded block, so it must run before the buffer is
 			// read.
 			cryptoStream.FlushFinalBlock();
-			byte[] inArray = memoryStream.ToArray();
+			byte[] cipherTextBytes = memoryStream.ToArray();
 			memoryStream.Close();
 			cryptoStream.Close();
-			return System.Convert.ToBase64String(inArray);
+			return System.Convert.ToBase64String(cipherTextBytes);
 		}
 
 		public static string Decrypt(string cipherText, string passPhrase, string saltValue, int passwordIterations, string initVector, int keySize) {
-			byte[] bytes = System.Text.Encoding.ASCII.GetBytes(initVector);
-			byte[] bytes2 = System.Text.Encoding.ASCII.GetBytes(saltValue);
-			byte[] array = System.Convert.FromBase64String(cipherText);
-			System.Security.Cryptography.Rfc2898DeriveBytes rfc2898DeriveBytes = new System.Security.Cryptography.Rfc2898DeriveBytes(passPhrase, bytes2, passwordIterations);
-			byte[] bytes3 = rfc2898DeriveBytes.GetBytes(keySize / 8);
+			byte[] initVectorBytes = System.Text.Encoding.ASCII.GetBytes(initVector);
+			byte[] saltValueBytes = System.Text.Encoding.ASCII.GetBytes(saltValue);
+			byte[] cipherTextBytes = System.Convert.FromBase64String(cipherText);
+			System.Security.Cryptography.Rfc2898DeriveBytes rfc2898DeriveBytes = new System.Security.Cryptography.Rfc2898DeriveBytes(passPhrase, saltValueBytes, passwordIterations);
+			byte[] keyBytes = rfc2898DeriveBytes.GetBytes(keySize / 8);
 			System.Security.Cryptography.RijndaelManaged rijndaelManaged = new System.Security.Cryptography.RijndaelManaged();
 			rijndaelManaged.Mode = System.Security.Cryptography.CipherMode.CBC;
-			System.Security.Cryptography.ICryptoTransform transform = rijndaelManaged.CreateDecryptor(bytes3, bytes);
-			System.IO.MemoryStream stream = new System.IO.MemoryStream(array);
+			System.Security.Cryptography.ICryptoTransform transform = rijndaelManaged.CreateDecryptor(keyBytes, initVectorBytes);
+			System.IO.MemoryStream stream = new System.IO.MemoryStream(cipherTextBytes);
 			System.Security.Cryptography.CryptoStream cryptoStream = new System.Security.Cryptography.CryptoStream(stream, transform, System.Security.Cryptography.CryptoStreamMode.Read);
 			// The plaintext is never longer than the ciphertext, so a buffer of that length is
 			// enough.
-			byte[] array2 = new byte[array.Length];
+			byte[] plainTextBytes = new byte[cipherTextBytes.Length];
 			// A single Read is relied on to return the whole plaintext, and count trims the unused
 			// bytes.
-			int count = cryptoStream.Read(array2, 0, array2.Length);
+			int count = cryptoStream.Read(plainTextBytes, 0, plainTextBytes.Length);
 			stream.Close();
 			cryptoStream.Close();
-			return System.Text.Encoding.UTF8.GetString(array2, 0, count);
+			return System.Text.Encoding.UTF8.GetString(plainTextBytes, 0, count);
 		}
 	}
 
@@ -177,7 +177,7 @@ namespace TopMostKing {
 
 				// cursor头
 				writer.Write((ushort)0);                // reserved
-				writer.Write((ushort)CURSOR_TYPE);      // type
+				writer.Write(CURSOR_TYPE);              // type
 				writer.Write((ushort)1);                // count
 
 				// 图标信息
